@@ -393,7 +393,7 @@ Public Class frmAddFeeds
                     Category = RM.GetString("fdProteinConc")
                 Case "By-Product Feed"
                     Category = RM.GetString("fdByProduct")
-                Case "Commerical Feed"
+                Case "Commercial Feed"
                     Category = RM.GetString("fdCommercial")
                 Case "Mineral"
                     Category = RM.GetString("fdMineral")
