@@ -186,14 +186,33 @@ Namespace Global.C1.Win.C1FlexGrid
         Public Property Height As Integer = -1
     End Class
 
-    Public Class RowCollection
-        Private ReadOnly Grid As C1FlexGrid
-        Private ReadOnly Items As New Collections.Generic.List(Of Row)
+    ' What the rows and the columns have in common: the count of fixed (header) ones.
+    Public MustInherit Class GridAxis
+        Protected ReadOnly Grid As C1FlexGrid
         Private m_Fixed As Integer = 1
-        Private m_DefaultSize As Integer = 17
 
         Friend Sub New(ByVal Owner As C1FlexGrid)
             Grid = Owner
+        End Sub
+
+        Public Property Fixed As Integer
+            Get
+                Return m_Fixed
+            End Get
+            Set(ByVal value As Integer)
+                m_Fixed = value
+                Grid.Changed()
+            End Set
+        End Property
+    End Class
+
+    Public Class RowCollection
+        Inherits GridAxis
+        Private ReadOnly Items As New Collections.Generic.List(Of Row)
+        Private m_DefaultSize As Integer = 17
+
+        Friend Sub New(ByVal Owner As C1FlexGrid)
+            MyBase.New(Owner)
             Count = 50
         End Sub
 
@@ -206,16 +225,6 @@ Namespace Global.C1.Win.C1FlexGrid
                     Items.Add(New Row())
                 End While
                 If Items.Count > value Then Items.RemoveRange(value, Items.Count - value)
-                Grid.Changed()
-            End Set
-        End Property
-
-        Public Property Fixed As Integer
-            Get
-                Return m_Fixed
-            End Get
-            Set(ByVal value As Integer)
-                m_Fixed = value
                 Grid.Changed()
             End Set
         End Property
@@ -238,12 +247,11 @@ Namespace Global.C1.Win.C1FlexGrid
     End Class
 
     Public Class ColumnCollection
-        Private ReadOnly Grid As C1FlexGrid
+        Inherits GridAxis
         Friend ReadOnly Widths As New Collections.Generic.List(Of Integer)
-        Private m_Fixed As Integer = 1
 
         Friend Sub New(ByVal Owner As C1FlexGrid)
-            Grid = Owner
+            MyBase.New(Owner)
             Count = 10
         End Sub
 
@@ -256,16 +264,6 @@ Namespace Global.C1.Win.C1FlexGrid
                     Widths.Add(75)
                 End While
                 If Widths.Count > value Then Widths.RemoveRange(value, Widths.Count - value)
-                Grid.Changed()
-            End Set
-        End Property
-
-        Public Property Fixed As Integer
-            Get
-                Return m_Fixed
-            End Get
-            Set(ByVal value As Integer)
-                m_Fixed = value
                 Grid.Changed()
             End Set
         End Property
