@@ -64,12 +64,48 @@ Partial Class frmSheep
     Friend WithEvents dgvRation As System.Windows.Forms.DataGridView
     Friend WithEvents btnRun As System.Windows.Forms.Button
     Friend WithEvents grdResults As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents mnuMain As System.Windows.Forms.MenuStrip
+    Friend WithEvents mnuFile As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuOpen As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSave As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSaveAs As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuConvertUS As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuConvertEU As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuExit As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuOptions As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuLanguage As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuAutoSave As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuAutoRun As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuUseRumDefAdj As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuHelp As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuRegister As System.Windows.Forms.ToolStripMenuItem
 
     'Required by the Windows Form Designer
     Private components As System.ComponentModel.IContainer
 
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Me.mnuMain = New System.Windows.Forms.MenuStrip()
+        Me.mnuFile = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuOpen = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuSave = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuSaveAs = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuSeparator1 = New System.Windows.Forms.ToolStripSeparator()
+        Me.mnuConvertUS = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuConvertEU = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuSeparator2 = New System.Windows.Forms.ToolStripSeparator()
+        Me.mnuExit = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuOptions = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuLanguage = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuSeparator3 = New System.Windows.Forms.ToolStripSeparator()
+        Me.mnuAutoSave = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuAutoRun = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuUseRumDefAdj = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuHelp = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuRegister = New System.Windows.Forms.ToolStripMenuItem()
         Me.tbcInputs = New System.Windows.Forms.TabControl()
         Me.tbpInputs = New System.Windows.Forms.TabPage()
         Me.tbpFeeds = New System.Windows.Forms.TabPage()
@@ -127,8 +163,91 @@ Partial Class frmSheep
         CType(Me.grdFeeds, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.dgvRation, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.grdResults, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.mnuMain.SuspendLayout()
         Me.tbcInputs.SuspendLayout()
         Me.SuspendLayout()
+        '
+        'mnuMain
+        '
+        Me.mnuMain.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuFile, Me.mnuOptions, Me.mnuHelp})
+        Me.mnuMain.Name = "mnuMain"
+        Me.mnuMain.TabIndex = 1
+        '
+        'mnuFile
+        '
+        Me.mnuFile.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuOpen, Me.mnuSave, Me.mnuSaveAs, Me.mnuSeparator1, Me.mnuConvertUS, Me.mnuConvertEU, Me.mnuSeparator2, Me.mnuExit})
+        Me.mnuFile.Name = "mnuFile"
+        '
+        'mnuOpen
+        '
+        Me.mnuOpen.Name = "mnuOpen"
+        Me.mnuOpen.ShortcutKeys = CType((System.Windows.Forms.Keys.Control Or System.Windows.Forms.Keys.O), System.Windows.Forms.Keys)
+        '
+        'mnuSave
+        '
+        Me.mnuSave.Name = "mnuSave"
+        Me.mnuSave.ShortcutKeys = CType((System.Windows.Forms.Keys.Control Or System.Windows.Forms.Keys.S), System.Windows.Forms.Keys)
+        '
+        'mnuSaveAs
+        '
+        Me.mnuSaveAs.Name = "mnuSaveAs"
+        '
+        'mnuSeparator1
+        '
+        Me.mnuSeparator1.Name = "mnuSeparator1"
+        '
+        'mnuConvertUS
+        '
+        Me.mnuConvertUS.Name = "mnuConvertUS"
+        '
+        'mnuConvertEU
+        '
+        Me.mnuConvertEU.Name = "mnuConvertEU"
+        '
+        'mnuSeparator2
+        '
+        Me.mnuSeparator2.Name = "mnuSeparator2"
+        '
+        'mnuExit
+        '
+        Me.mnuExit.Name = "mnuExit"
+        '
+        'mnuOptions
+        '
+        Me.mnuOptions.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuLanguage, Me.mnuSeparator3, Me.mnuAutoSave, Me.mnuAutoRun, Me.mnuUseRumDefAdj})
+        Me.mnuOptions.Name = "mnuOptions"
+        '
+        'mnuLanguage
+        '
+        Me.mnuLanguage.Name = "mnuLanguage"
+        '
+        'mnuSeparator3
+        '
+        Me.mnuSeparator3.Name = "mnuSeparator3"
+        '
+        'mnuAutoSave
+        '
+        Me.mnuAutoSave.Name = "mnuAutoSave"
+        Me.mnuAutoSave.CheckOnClick = True
+        '
+        'mnuAutoRun
+        '
+        Me.mnuAutoRun.Name = "mnuAutoRun"
+        Me.mnuAutoRun.CheckOnClick = True
+        '
+        'mnuUseRumDefAdj
+        '
+        Me.mnuUseRumDefAdj.Name = "mnuUseRumDefAdj"
+        Me.mnuUseRumDefAdj.CheckOnClick = True
+        '
+        'mnuHelp
+        '
+        Me.mnuHelp.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuRegister})
+        Me.mnuHelp.Name = "mnuHelp"
+        '
+        'mnuRegister
+        '
+        Me.mnuRegister.Name = "mnuRegister"
         '
         'tbcInputs
         '
@@ -614,16 +733,21 @@ Partial Class frmSheep
         '
         'frmSheep
         '
-        Me.ClientSize = New System.Drawing.Size(792, 566)
+        Me.ClientSize = New System.Drawing.Size(792, 590)
         Me.Controls.Add(Me.tbcInputs)
-        Me.MinimumSize = New System.Drawing.Size(800, 600)
+        Me.Controls.Add(Me.mnuMain)
+        Me.MainMenuStrip = Me.mnuMain
+        Me.MinimumSize = New System.Drawing.Size(800, 624)
         Me.Name = "frmSheep"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         CType(Me.grdFeeds, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.dgvRation, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.grdResults, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.mnuMain.ResumeLayout(False)
+        Me.mnuMain.PerformLayout()
         Me.tbcInputs.ResumeLayout(False)
         Me.ResumeLayout(False)
+        Me.PerformLayout()
 
     End Sub
 End Class

@@ -31,6 +31,16 @@ Public Class frmSheep
             If TypeOf Ctl Is Label Then Ctl.Text = RM.GetString("sh" & Mid(Ctl.Name, 4))
         Next
         chkIndigenous.Text = RM.GetString("shIndigenous")
+        ' Each menu item's text is the key sh + its name after mnu.
+        For Each Menu As ToolStripMenuItem In mnuMain.Items
+            Menu.Text = RM.GetString("sh" & Mid(Menu.Name, 4))
+            For Each Item As ToolStripItem In Menu.DropDownItems
+                If TypeOf Item Is ToolStripMenuItem Then Item.Text = RM.GetString("sh" & Mid(Item.Name, 4))
+            Next
+        Next
+        mnuAutoSave.Checked = AutoSave
+        mnuAutoRun.Checked = AutoRun
+        mnuUseRumDefAdj.Checked = UseRumDefAdj
         cboAnimalType.Items.Clear()
         For Each AnimalType As String In AnimalTypes
             cboAnimalType.Items.Add(RM.GetString("at" & Replace(AnimalType, " ", "")))
@@ -218,5 +228,77 @@ Public Class frmSheep
             Next
         End With
         grdResults.AutoSizeCols()
+    End Sub
+
+    ''' <summary>Asks for a simulation file in LastDirectory; returns "" when none is chosen.</summary>
+    Private Function PickSimulation(ByVal Dlg As FileDialog) As String
+        Dlg.Filter = RM.GetString("shFilter")
+        Dlg.InitialDirectory = LastDirectory
+        Dlg.FileName = LastSimName
+        If Dlg.ShowDialog(Me) <> DialogResult.OK Then Return ""
+        Return Dlg.FileName
+    End Function
+
+    ''' <summary>Makes PathAndName the current simulation, the one that Save and the settings file name.</summary>
+    Private Sub SetLastSimulation(ByVal PathAndName As String)
+        Dim FI As New IO.FileInfo(PathAndName)
+        LastSimulation = PathAndName
+        LastDirectory = FI.DirectoryName
+        LastSimName = FI.Name
+        Me.Text = RM.GetString("csdMsg6") & LastSimName
+    End Sub
+
+    Private Sub mnuOpen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuOpen.Click
+        Dim PathAndName As String = PickSimulation(New OpenFileDialog)
+        If PathAndName = "" Then Exit Sub
+        LoadSimulation(PathAndName)
+        SetLastSimulation(PathAndName)
+        SetUpSheep()
+    End Sub
+
+    Private Sub mnuSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSave.Click
+        SaveSimulation(LastSimulation)
+    End Sub
+
+    Private Sub mnuSaveAs_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSaveAs.Click
+        Dim PathAndName As String = PickSimulation(New SaveFileDialog)
+        If PathAndName = "" Then Exit Sub
+        SaveSimulation(PathAndName)
+        SetLastSimulation(PathAndName)
+    End Sub
+
+    Private Sub mnuConvert_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuConvertUS.Click, mnuConvertEU.Click
+        Dim PathAndName As String = PickSimulation(New OpenFileDialog)
+        If PathAndName <> "" Then ConvertSimDataFile(PathAndName, sender Is mnuConvertUS)
+    End Sub
+
+    Private Sub mnuExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuExit.Click
+        Me.Close()
+    End Sub
+
+    Private Sub mnuLanguage_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuLanguage.Click
+        Dim SelectLanguage As New frmSelectLanguageForm
+        SelectLanguage.ShowDialog(Me)
+    End Sub
+
+    Private Sub mnuOption_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAutoSave.CheckedChanged, mnuAutoRun.CheckedChanged, mnuUseRumDefAdj.CheckedChanged
+        If SettingUp Then Exit Sub
+        AutoSave = mnuAutoSave.Checked
+        AutoRun = mnuAutoRun.Checked
+        UseRumDefAdj = mnuUseRumDefAdj.Checked
+    End Sub
+
+    Private Sub mnuRegister_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuRegister.Click
+        Dim Registration As New frmRegistrationForm
+        Registration.ShowDialog(Me)
+    End Sub
+
+    ''' <summary>
+    ''' With AutoSave set the simulation is saved; the settings file always is, so that the next start
+    ''' finds the last simulation, the language and the options.
+    ''' </summary>
+    Private Sub frmSheep_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        If AutoSave Then SaveSimulation(LastSimulation)
+        SaveDefaultData(AppPath & "\SheepDefaultData.dat")
     End Sub
 End Class

@@ -8,6 +8,7 @@ Public Class ConvertTests
         Try
             StartLikeMain()
             frmMain = New frmSheep
+            frmMain.Show()
             Sheep.SBW = 62.5F
             Sheep.AddFeedToRation(NewFeed("Hay, 2nd cut", 12.5F), 1.25F)
             Dim File As String = IO.Path.Combine(Folder, "ewe.shp")
@@ -21,16 +22,20 @@ Public Class ConvertTests
             Assert.Contains(Environment.NewLine & "62,5" & Environment.NewLine, EUText)
             Assert.Contains("Hay, 2nd cut", EUText)
 
+            LastDirectory = Folder
             Clicker = AnswerMessages("Yes", Captions)
-            ConvertSimDataFile(IO.Path.Combine(Folder, "ewe (EU).shp"), True)
+            Dim Picker As Timer = AnswerMessages("Open", Captions, IO.Path.Combine(Folder, "ewe (EU).shp"))
+            frmMain.mnuConvertUS.PerformClick()
+            Picker.Stop()
             Clicker.Stop()
-            Assert.Equal({"Conversion Complete", "Conversion Complete"}, Captions)
+            Assert.Equal({"Conversion Complete", "Open", "Conversion Complete"}, Captions)
             Assert.Equal(62.5F, Sheep.SBW, 3)
             Assert.Equal(12.5F, CType(Sheep.Ration(0), clsFeed).CP)
             Assert.Equal(1.25F, CSng(Sheep.QtyFed(0)))
             Assert.Equal("ewe (EU) (US).shp", LastSimName)
             Assert.Equal("Small Ruminant Nutrition System - ewe (EU) (US).shp", frmMain.Text)
         Finally
+            frmMain.Close()
             Threading.Thread.CurrentThread.CurrentCulture = OldCulture
             IO.Directory.Delete(Folder, True)
         End Try

@@ -5,6 +5,7 @@ Friend Module Helpers
     Public Sub StartLikeMain()
         UseRegionalSettings = False
         AutoRun = False
+        AutoSave = False
         SetRegionalData("en-US")
         CreateDefaultSimulation()
         LastSimName = "Default Lactating Ewe.shp"
@@ -27,21 +28,25 @@ Friend Module Helpers
     End Function
 
     ''' <summary>
-    ''' Answers the next message box by clicking Button; Captions collects the caption of each box
-    ''' answered.
+    ''' Answers the next message box or file dialog by clicking Button, after typing FileName into a
+    ''' file dialog; Captions collects the caption of each box answered.
     ''' </summary>
-    Public Function AnswerMessages(ByVal Button As String, ByVal Captions As List(Of String)) As Timer
+    Public Function AnswerMessages(ByVal Button As String, ByVal Captions As List(Of String), Optional ByVal FileName As String = Nothing) As Timer
         Dim Clicker As New Timer With {.Interval = 100}
         AddHandler Clicker.Tick,
             Sub()
                 Dim Forms(Application.OpenForms.Count - 1) As Form
                 CType(Application.OpenForms, ICollection).CopyTo(Forms, 0)
                 For Each Frm As Form In Forms
-                    If Frm.GetType().Name <> "MessageBoxForm" Then Continue For
+                    If Frm.GetType().Name <> "MessageBoxForm" AndAlso Frm.GetType().Name <> "DialogForm" Then Continue For
+                    For Each Ctl As Control In Frm.Controls
+                        If FileName IsNot Nothing AndAlso TypeOf Ctl Is ComboBox AndAlso CType(Ctl, ComboBox).DropDownStyle = ComboBoxStyle.DropDown Then Ctl.Text = FileName
+                    Next
                     For Each Ctl As Control In Frm.Controls
                         If TypeOf Ctl Is Button AndAlso Ctl.Text = Button Then
                             Captions.Add(Frm.Text)
-                            CType(Ctl, Button).PerformClick()
+                            ' Clicked after this tick, so that a box which the click opens is answered by the next one.
+                            Ctl.BeginInvoke(New MethodInvoker(AddressOf CType(Ctl, Button).PerformClick))
                             Return
                         End If
                     Next

@@ -102,4 +102,36 @@ Public Class MainFormTests
         Assert.Equal(Format(Sheep.MEMaint, "0.00"), Frm.grdResults(4, 1))
         Frm.Close()
     End Sub
+
+    <Fact>
+    Public Sub SimulationIsSavedAsSavedAndOpenedFromTheFileMenu()
+        Dim Frm As frmSheep = ShowMain()
+        Dim Folder As String = IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())
+        IO.Directory.CreateDirectory(Folder)
+        Try
+            FeedTwo()
+            LastDirectory = Folder
+            Dim File As String = IO.Path.Combine(Folder, "ewe.shp")
+            Dim Captions As New List(Of String)
+            Dim Clicker As Timer = AnswerMessages("Save", Captions, File)
+            Frm.mnuSaveAs.PerformClick()
+            Clicker.Stop()
+            Assert.Equal(File, LastSimulation)
+            TypeInto(Frm.txtAge, "4")
+            Frm.mnuSave.PerformClick()
+
+            CreateDefaultSimulation()
+            Clicker = AnswerMessages("Open", Captions, File)
+            Frm.mnuOpen.PerformClick()
+            Clicker.Stop()
+            Assert.Equal({"Save As", "Open"}, Captions)
+            Assert.Equal(4.0F, Sheep.Age)
+            Assert.Equal("4", Frm.txtAge.Text)
+            Assert.Equal(2, Frm.lstFeeds.Items.Count)
+            Assert.Equal("Small Ruminant Nutrition System - ewe.shp", Frm.Text)
+        Finally
+            Frm.Close()
+            IO.Directory.Delete(Folder, True)
+        End Try
+    End Sub
 End Class

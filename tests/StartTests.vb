@@ -1,6 +1,6 @@
 Public Class StartTests
     <Fact>
-    Public Sub LoadDefaultDataCreatesTheSettingsAndReadsThemBack()
+    Public Sub SettingsAreCreatedAndWhatTheMainFormLeavesIsReadAtTheNextStart()
         Dim OldAppPath As String = AppPath
         AppPath = IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())
         IO.Directory.CreateDirectory(AppPath)
@@ -10,19 +10,29 @@ Public Class StartTests
             Assert.True(IO.File.Exists(IO.Path.Combine(AppPath, "SheepDefaultData.dat")))
             Assert.True(IO.File.Exists(IO.Path.Combine(AppPath, "Default Lactating Ewe.shp")))
 
-            Sheep.Age = 5
-            SaveSimulation(LastSimulation)
-            AutoRun = True
-            SaveDefaultData(AppPath & "\SheepDefaultData.dat")
-            AutoRun = False
-            Sheep = Nothing
+            AutoSave = False
+            frmMain = New frmSheep
+            frmMain.Show()
+            frmMain.mnuAutoSave.PerformClick()
+            frmMain.mnuAutoRun.PerformClick()
+            frmMain.mnuUseRumDefAdj.PerformClick()
+            Assert.True(AutoSave And AutoRun And Not UseRumDefAdj)
+            TypeInto(frmMain.txtAge, "5")
+            frmMain.Close()
+            Dim Settings() As String = IO.File.ReadAllLines(IO.Path.Combine(AppPath, "SheepDefaultData.dat"))
+            Assert.Equal({LastSimulation, LastDirectory, "Default Lactating Ewe.shp", "True", "True", "False"}, Settings.Take(6))
 
+            AutoRun = False
+            UseRumDefAdj = True
+            Sheep = Nothing
             LoadDefaultData()
             Assert.True(AutoRun)
+            Assert.False(UseRumDefAdj)
             Assert.Equal(5.0F, Sheep.Age)
             Assert.Equal("Lactating Ewe", Sheep.AnimalType)
         Finally
-            AutoRun = False
+            StartLikeMain()
+            UseRumDefAdj = True
             IO.Directory.Delete(AppPath, True)
             AppPath = OldAppPath
         End Try
