@@ -6,9 +6,7 @@ Public Class ConvertTests
         Dim Folder As String = IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())
         IO.Directory.CreateDirectory(Folder)
         Try
-            StartLikeMain()
-            frmMain = New frmSheep
-            frmMain.Show()
+            ShowMain()
             Sheep.SBW = 62.5F
             Sheep.AddFeedToRation(NewFeed("Hay, 2nd cut", 12.5F), 1.25F)
             Dim File As String = IO.Path.Combine(Folder, "ewe.shp")

@@ -11,6 +11,15 @@ Friend Module Helpers
         LastSimName = "Default Lactating Ewe.shp"
     End Sub
 
+    ''' <summary>Starts like Main and shows a new main form, as frmMain.</summary>
+    Public Function ShowMain() As frmSheep
+        StartLikeMain()
+        frmMain = New frmSheep
+        frmMain.Show()
+        Application.DoEvents()
+        Return frmMain
+    End Function
+
     ''' <summary>
     ''' Types Text into Box and leaves it. Without a window manager the form never gets the focus,
     ''' so the Validated event that leaving the box raises is raised here directly.

@@ -8,9 +8,7 @@ Public Class LanguageTests
 
     <Fact>
     Public Sub ChosenLanguageRelabelsTheDialogAndTheMainForm()
-        StartLikeMain()
-        frmMain = New frmSheep
-        frmMain.Show()
+        ShowMain()
         Try
             Dim Dlg As frmSelectLanguageForm = ShowDialogOverMain()
             Assert.True(Dlg.grpLanguage.Enabled)

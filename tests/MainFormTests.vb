@@ -1,12 +1,4 @@
 Public Class MainFormTests
-    Private Function ShowMain() As frmSheep
-        StartLikeMain()
-        frmMain = New frmSheep
-        frmMain.Show()
-        Application.DoEvents()
-        Return frmMain
-    End Function
-
     Private Sub FeedTwo()
         Sheep.AddFeedToRation(NewFeed("Hay", 10), 1.0F)
         Sheep.AddFeedToRation(NewFeed("Meal", 40), 0.5F)
