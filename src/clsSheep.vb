@@ -449,12 +449,15 @@ Public Class clsSheep
 
     'Remove a feed from the Ration
     Public Sub RemoveFeedFromRation(ByVal Feed As clsFeed)
-        ' The index is taken before Remove so that the amount at the same position can be dropped,
-        ' keeping QtyFed aligned with Ration.
-        Dim TempLoc As Integer = Ration.IndexOf(Feed)
+        ' The feed is found by FeedName, as RationContains finds it, and the amount at the same
+        ' position goes with it, keeping QtyFed aligned with Ration.
+        Dim TempLoc As Integer = -1
+        For i As Integer = 0 To Ration.Count - 1
+            If Ration(i).feedname = Feed.FeedName Then TempLoc = i
+        Next
 
         If RationContains(Feed.FeedName) Then
-            Ration.Remove(Feed)
+            Ration.RemoveAt(TempLoc)
             QtyFed.RemoveAt(TempLoc)
             NF = NF - 1
         End If
@@ -1274,8 +1277,9 @@ Public Class clsSheep
         Bact_Urinary_N_Excess = Total_Bact_N_Diff - RecycledN
 
         If Bact_Urinary_N_Excess < 0 Then Bact_Urinary_N_Excess = 0
-        ' Reset on each run, so it reads 0 unless the adjustment runs.
+        ' Reset on each run, so they read 0 and Nothing unless the adjustment runs.
         FC_RED_Ratio = 0
+        FCRed = Nothing
         If Total_Bact_N_Diff < 0 And UseRumDefAdj Then RuminalDeficiencyAdjustment()
 
     End Sub
@@ -1429,8 +1433,8 @@ Public Class clsSheep
 
             RECA(FdLoc) = CA(FdLoc) * (Kp(FdLoc) / (Feed.CHO_A + Kp(FdLoc)))
             RECB1(FdLoc) = CB1(FdLoc) * (Kp(FdLoc) / (Feed.CHO_B1 + Kp(FdLoc)))
-            ' FCRed exists only after RuminalDeficiencyAdjustment has run. The fibre it held back
-            ' from degradation is added to escape here.
+            ' FCRed exists only when RuminalDeficiencyAdjustment ran in this run. The fibre it held
+            ' back from degradation is added to escape here.
             If Not IsNothing(FCRed) Then
                 RECB2(FdLoc) = (CB2(FdLoc) * (Kp(FdLoc) / (Kd_Adj(FdLoc) + Kp(FdLoc))) + FCRed(FdLoc))
             Else
@@ -2417,7 +2421,7 @@ Public Class clsSheep
                 PredDMI = (((130.9 * TotalMEConc / 4.398) + (0.384 * FBW) - 18.75) * (FBW ^ 0.75)) / 1000
             Case Is = "Male Kid", "Female Kid"
                 PredDMI = (((104.7 * TotalMEConc / 4.398) + (0.307 * FBW) - 15) * (FBW ^ 0.75)) / 1000
-            Case Is = "Bily"
+            Case Is = "Goat Wether"
                 PredDMI = 0.53 + (0.0135 * FBW)
             ' Types that match no case leave PredDMI at its previous value.
             Case Else

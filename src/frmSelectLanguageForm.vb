@@ -14,7 +14,8 @@ Public Class frmSelectLanguageForm
 
             Dim TmpLanguageSetting As String
             ' Uses the parent culture's English name, so es-MX and es-ES both give "Spanish" and
-            ' select radSpanish. A name not in this list leaves every button as it was.
+            ' select radSpanish. Chinese parents are named with their script, as in "Chinese
+            ' (Simplified) Legacy". A name not in this list leaves every button as it was.
             TmpLanguageSetting = curCulture.Parent.EnglishName
             If TmpLanguageSetting = "English" Then
                 ' Checking a button in Load raises its CheckedChanged, so the language is stored
@@ -30,7 +31,7 @@ Public Class frmSelectLanguageForm
                 radKorean.Checked = True
             ElseIf TmpLanguageSetting = "Portuguese" Then
                 radPortuguese.Checked = True
-            ElseIf TmpLanguageSetting = "Chinese" Then
+            ElseIf TmpLanguageSetting Like "Chinese*" Then
                 radChinese.Checked = True
             ElseIf TmpLanguageSetting = "Arabic" Then
                 radArabic.Checked = True
@@ -113,7 +114,7 @@ Public Class frmSelectLanguageForm
             ElseIf TmpLanguageSetting = "Portuguese" Then
                 radPortuguese.Checked = True
                 LanguageSetting = "pt-BR"
-            ElseIf TmpLanguageSetting = "Chinese" Then
+            ElseIf TmpLanguageSetting Like "Chinese*" Then
                 radChinese.Checked = True
                 LanguageSetting = "zh-CN"
             ElseIf TmpLanguageSetting = "Arabic" Then
@@ -150,7 +151,7 @@ Public Class frmSelectLanguageForm
             ElseIf TmpLanguageSetting = "Portuguese" Then
                 radPortuguese.Checked = True
                 LanguageSetting = "pt-BR"
-            ElseIf TmpLanguageSetting = "Chinese" Then
+            ElseIf TmpLanguageSetting Like "Chinese*" Then
                 radChinese.Checked = True
                 LanguageSetting = "zh-CN"
             ElseIf TmpLanguageSetting = "Arabic" Then
@@ -185,11 +186,10 @@ Public Class frmSelectLanguageForm
     End Sub
 
     ''' <summary>
-    ''' Korean, Chinese and Arabic are not in this Handles list, so checking one of them does not
-    ''' run this handler. The handler can run more than once per click, and it reads the checked
-    ''' button rather than the sender.
+    ''' The handler can run more than once per click, and it reads the checked button rather than
+    ''' the sender.
     ''' </summary>
-    Private Sub radEnglish_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles radEnglish.CheckedChanged, radSpanish.CheckedChanged, radItalian.CheckedChanged, radFrench.CheckedChanged, radPortuguese.CheckedChanged, radTurkish.CheckedChanged
+    Private Sub radEnglish_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles radEnglish.CheckedChanged, radSpanish.CheckedChanged, radItalian.CheckedChanged, radFrench.CheckedChanged, radPortuguese.CheckedChanged, radTurkish.CheckedChanged, radKorean.CheckedChanged, radChinese.CheckedChanged, radArabic.CheckedChanged
 
         RetrieveLanguage()
 

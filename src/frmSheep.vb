@@ -251,8 +251,12 @@ Public Class frmSheep
     Private Sub mnuOpen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuOpen.Click
         Dim PathAndName As String = PickSimulation(New OpenFileDialog)
         If PathAndName = "" Then Exit Sub
-        LoadSimulation(PathAndName)
-        SetLastSimulation(PathAndName)
+        Try
+            LoadSimulation(PathAndName)
+            SetLastSimulation(PathAndName)
+        Catch
+            OpenFailed()
+        End Try
         SetUpSheep()
     End Sub
 
@@ -269,7 +273,26 @@ Public Class frmSheep
 
     Private Sub mnuConvert_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuConvertUS.Click, mnuConvertEU.Click
         Dim PathAndName As String = PickSimulation(New OpenFileDialog)
-        If PathAndName <> "" Then ConvertSimDataFile(PathAndName, sender Is mnuConvertUS)
+        If PathAndName = "" Then Exit Sub
+        Dim Current As clsSheep = Sheep
+        Try
+            ConvertSimDataFile(PathAndName, sender Is mnuConvertUS)
+        Catch When Sheep IsNot Current
+            ' Only opening the converted file replaces Sheep; it could not be read.
+            OpenFailed()
+            SetUpSheep()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' LoadSimulation could not read a file and left the default ewe in Sheep. As at the start, the
+    ''' default becomes the current simulation, so that Save writes over no other file; SetUpSheep
+    ''' then shows it and its name.
+    ''' </summary>
+    Private Sub OpenFailed()
+        MsgBox(RM.GetString("shMsgOpen"), MsgBoxStyle.Information, RM.GetString("ldMsg4"))
+        LastSimulation = AppPath & "\Default Lactating Ewe.shp"
+        LastSimName = "Default Lactating Ewe.shp"
     End Sub
 
     Private Sub mnuExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuExit.Click

@@ -50,10 +50,12 @@ Module modSheep
 
     Public SettingUp As Boolean = False
     ''' <summary>
-    ''' Loads settings before SetRegionalData, because LanguageSetting and UseRegionalSettings come
-    ''' from the settings file.
+    ''' SetRegionalData runs first with the default language, so that RM serves the messages shown
+    ''' when the settings or the last simulation cannot be read, and again after the settings are
+    ''' loaded, because LanguageSetting and UseRegionalSettings come from the settings file.
     ''' </summary>
     Public Sub Main()
+        SetRegionalData(LanguageSetting)
         Try
             LoadDefaultData()
         Catch
@@ -326,12 +328,13 @@ Module modSheep
     End Sub
 
     ''' <summary>
-    ''' Replaces the global Sheep with the contents of the file. A missing file or any read or parse
-    ''' error leaves the default ewe in Sheep instead, and LastSimulation is not changed.
+    ''' Replaces the global Sheep with the contents of the file. A missing file leaves the default
+    ''' ewe in Sheep instead; so does a read or parse error, which is then thrown on to the caller.
+    ''' LastSimulation is not changed.
     ''' </summary>
     Public Sub LoadSimulation(ByVal PathAndName As String)
         Dim FD As clsFeed
-        Dim FS As IO.FileStream
+        Dim FS As IO.FileStream = Nothing
         Dim Qty As Single
         Dim SR As IO.StreamReader
         Dim i, NumFeeds As Integer
@@ -391,7 +394,9 @@ Module modSheep
             SR.Close()
             FS.Close()
         Catch ex As Exception
+            If Not IsNothing(FS) Then FS.Close()
             CreateDefaultSimulation()
+            Throw
         End Try
     End Sub
 

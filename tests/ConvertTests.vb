@@ -32,6 +32,18 @@ Public Class ConvertTests
             Assert.Equal(1.25F, CSng(Sheep.QtyFed(0)))
             Assert.Equal("ewe (EU) (US).shp", LastSimName)
             Assert.Equal("Small Ruminant Nutrition System - ewe (EU) (US).shp", frmMain.Text)
+
+            IO.File.WriteAllLines(IO.Path.Combine(Folder, "bad.shp"), {"Ram", "old"})
+            Captions.Clear()
+            Dim Answer As Timer = AnswerMessages("OK", Captions)
+            Clicker = AnswerMessages("Yes", Captions)
+            Picker = AnswerMessages("Open", Captions, IO.Path.Combine(Folder, "bad.shp"))
+            frmMain.mnuConvertUS.PerformClick()
+            Picker.Stop()
+            Clicker.Stop()
+            Answer.Stop()
+            Assert.Equal({"Open", "Conversion Complete", "Open Simulation"}, Captions)
+            Assert.Equal("Default Lactating Ewe.shp", LastSimName)
         Finally
             frmMain.Close()
             Threading.Thread.CurrentThread.CurrentCulture = OldCulture

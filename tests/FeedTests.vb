@@ -51,5 +51,8 @@ Public Class FeedTests
         Assert.Equal("Meal", CType(Sheep.Ration(0), clsFeed).FeedName)
         Assert.Equal(New Object() {0.5F}, Sheep.QtyFed.ToArray())
         Assert.Equal(1, Sheep.NF)
+
+        Sheep.RemoveFeedFromRation(NewFeed("Meal", 40))
+        Assert.Equal(0, Sheep.Ration.Count + Sheep.QtyFed.Count + Sheep.NF)
     End Sub
 End Class

@@ -9,6 +9,7 @@ Public Class LanguageTests
     <Fact>
     Public Sub ChosenLanguageRelabelsTheDialogAndTheMainForm()
         ShowMain()
+        Dim Regional As Globalization.CultureInfo = orgCulture
         Try
             Dim Dlg As frmSelectLanguageForm = ShowDialogOverMain()
             Assert.True(Dlg.grpLanguage.Enabled)
@@ -26,11 +27,18 @@ Public Class LanguageTests
             Assert.Equal("Inputs", frmMain.tbpInputs.Text)
 
             Dlg = ShowDialogOverMain()
+            Dlg.radKorean.Checked = True
+            Dlg.radArabic.Checked = True
+            Assert.Equal("ar-SA", LanguageSetting)
+            orgCulture = New Globalization.CultureInfo("zh-CN")
             Dlg.chkUseRegionalSettings.Checked = True
+            Assert.True(Dlg.radChinese.Checked)
+            Assert.Equal("zh-CN", LanguageSetting)
             Assert.True(UseRegionalSettings)
             Assert.False(Dlg.grpLanguage.Enabled)
             Dlg.Close()
         Finally
+            orgCulture = Regional
             frmMain.Close()
             StartLikeMain()
         End Try

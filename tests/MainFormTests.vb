@@ -56,16 +56,26 @@ Public Class MainFormTests
     <Fact>
     Public Sub RunShowsTheResultsThatTheModelComputed()
         Dim Frm As frmSheep = ShowMain()
-        FeedTwo()
+        Dim Straw As clsFeed = NewFeed("Straw", 2)
+        Sheep.AddFeedToRation(Straw, 1.0F)
         Frm.tbcInputs.SelectedTab = Frm.tbpResults
         Application.DoEvents()
         Frm.btnRun.PerformClick()
+        Assert.True(Sheep.FC_RED_Ratio > 0)
+        Sheep.RemoveFeedFromRation(Straw)
+        FeedTwo()
+        Frm.btnRun.PerformClick()
+        Assert.Equal(0, Sheep.FC_RED_Ratio)
         Assert.Equal(30, Frm.grdResults.Rows.Count)
         Assert.Equal("Dry matter intake", Frm.grdResults(1, 0))
         Assert.Equal(Format(1.5, "0.00"), Frm.grdResults(1, 1))
         Assert.True(Sheep.MEI > 0)
         Assert.Equal(Format(Sheep.MEI, "0.00"), Frm.grdResults(3, 1))
         Assert.Equal(Format(Sheep.MPBalance, "0.00"), Frm.grdResults(16, 1))
+
+        Frm.cboAnimalType.SelectedIndex = 9
+        Frm.btnRun.PerformClick()
+        Assert.Equal(Format(0.53 + 0.0135 * Sheep.FBW, "0.00"), Frm.grdResults(2, 1))
         Frm.Close()
     End Sub
 
@@ -121,6 +131,19 @@ Public Class MainFormTests
             Assert.Equal("4", Frm.txtAge.Text)
             Assert.Equal(2, Frm.lstFeeds.Items.Count)
             Assert.Equal("Small Ruminant Nutrition System - ewe.shp", Frm.Text)
+
+            Dim Bad As String = IO.Path.Combine(Folder, "bad.shp")
+            IO.File.WriteAllLines(Bad, {"Ram", "old"})
+            Captions.Clear()
+            Dim Answer As Timer = AnswerMessages("OK", Captions)
+            Clicker = AnswerMessages("Open", Captions, Bad)
+            Frm.mnuOpen.PerformClick()
+            Clicker.Stop()
+            Answer.Stop()
+            Assert.Equal({"Open", "Open Simulation"}, Captions)
+            Assert.Equal(AppPath & "\Default Lactating Ewe.shp", LastSimulation)
+            Assert.Equal("Lactating Ewe", Frm.cboAnimalType.Text)
+            Assert.Equal("Small Ruminant Nutrition System - Default Lactating Ewe.shp", Frm.Text)
         Finally
             Frm.Close()
             IO.Directory.Delete(Folder, True)

@@ -30,6 +30,14 @@ Public Class StartTests
             Assert.False(UseRumDefAdj)
             Assert.Equal(5.0F, Sheep.Age)
             Assert.Equal("Lactating Ewe", Sheep.AnimalType)
+
+            IO.File.WriteAllLines(LastSimulation, {"Ram", "old"})
+            Dim Captions As New List(Of String)
+            Dim Clicker As Timer = AnswerMessages("OK", Captions)
+            LoadDefaultData()
+            Clicker.Stop()
+            Assert.Equal({"Open Simulation"}, Captions)
+            Assert.Equal("Lactating Ewe", IO.File.ReadLines(LastSimulation).First())
         Finally
             StartLikeMain()
             UseRumDefAdj = True
