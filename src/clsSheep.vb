@@ -456,7 +456,7 @@ Public Class clsSheep
             If Ration(i).feedname = Feed.FeedName Then TempLoc = i
         Next
 
-        If RationContains(Feed.FeedName) Then
+        If TempLoc >= 0 Then
             Ration.RemoveAt(TempLoc)
             QtyFed.RemoveAt(TempLoc)
             NF = NF - 1
