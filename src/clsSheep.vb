@@ -453,7 +453,7 @@ Public Class clsSheep
         ' position goes with it, keeping QtyFed aligned with Ration.
         Dim TempLoc As Integer = -1
         For i As Integer = 0 To Ration.Count - 1
-            If Ration(i).feedname = Feed.FeedName Then TempLoc = i
+            If Ration(i).FeedName = Feed.FeedName Then TempLoc = i
         Next
 
         If TempLoc >= 0 Then
@@ -466,8 +466,8 @@ Public Class clsSheep
     Public Function RationContains(ByVal FdName As String) As Boolean
         'Check if Ration contains FdName
         For i As Integer = 0 To Ration.Count - 1
-            ' Ration holds Object, so feedname is resolved at run time through late binding.
-            If Ration(i).feedname = FdName Then Return True    'Ration contains FdName
+            ' Ration holds Object, so FeedName is resolved at run time through late binding.
+            If Ration(i).FeedName = FdName Then Return True    'Ration contains FdName
         Next
 
         Return False    'Ration does not contain FdName
@@ -1727,7 +1727,7 @@ Public Class clsSheep
             QtyF = QtyFed(FdLoc)
 
             'concentration of lactation net energy
-            NEl_Conc(FdLoc) = MEng_Conc(FdLoc) * 0.644
+            NEl_Conc(FdLoc) = MEng_Conc(FdLoc) * kl
             If AnimalType = "Lactating Ewe" Or AnimalType = "Lactating Does" Then
 
                 NEm_Conc(FdLoc) = NEl_Conc(FdLoc)
@@ -1748,9 +1748,7 @@ Public Class clsSheep
 
         Next Feed
 
-        ' 0.644 matches kl. The per-feed NEl_Conc above uses the same literal, so change both
-        ' together.
-        TotalNElConc = TotalMEConc * 0.644
+        TotalNElConc = TotalMEConc * kl
 
         If AnimalType = "Lactating Ewe" Or AnimalType = "Lactating Does" Then
             TotalNEmConc = TotalNElConc
@@ -2044,18 +2042,18 @@ Public Class clsSheep
 
     Public Sub LactationProteinRequirements()
 
-        Dim kp As Single
+        Dim kl_p As Single
 
-        If AnimalType = "Lactating Ewe" Then kp = 0.58
-        If AnimalType = "Lactating Does" Then kp = 0.62
+        If AnimalType = "Lactating Ewe" Then kl_p = 0.58
+        If AnimalType = "Lactating Does" Then kl_p = 0.62
 
         '**************** Lactation Protein Requirements, FOM, SV
 
         If AnimalType = "Lactating Ewe" Or AnimalType = "Lactating Does" Then
             ' PP is a percent, so × 10 gives the amount per kg of milk. PP 5.2 and Yn 1.5 give 78;
-            ' with kp 0.58, MPLact is 134.5.
+            ' with kl_p 0.58, MPLact is 134.5.
             NPLact = PP * 10 * Yn 'PP = percent protein
-            MPLact = NPLact / kp
+            MPLact = NPLact / kl_p
 
             If Yn > 0 Then MPLact_per_kg = MPLact / Yn Else MPLact_per_kg = 0
 
