@@ -52,15 +52,12 @@ Public Class frmAddFeeds
         Dim Feed As clsFeed
         Dim Feeds As ArrayList = New ArrayList
 
-        Feeds.Clear()
-
         'Find which feeds are selected
         For Ctr As Integer = 0 To Me.Controls.Count - 1
             ' Every control of exactly type ListBox is treated as a feed category list. Another
             ' ListBox on this form would have its selections queried as feed names too.
             If Me.Controls(Ctr).GetType Is GetType(ListBox) Then
-                Dim ListSelected As ListBox = Nothing
-                ListSelected = CType(Controls.Item(Ctr), ListBox)
+                Dim ListSelected As ListBox = CType(Controls.Item(Ctr), ListBox)
                 ' Items are the feed name strings added in SetUpFeedLists.
                 For Each SelectedFeed In ListSelected.SelectedItems       'Recursively move through selecetd items
                     Feeds.Add(SelectedFeed)                               'and add them to the selected feeds array
@@ -112,8 +109,6 @@ Public Class frmAddFeeds
         Next
         CB = New OleDbCommandBuilder(DA)
         DS = New DataSet
-
-        DS.Clear()
         DA.FillSchema(DS, SchemaType.Source, "FeedLibrary")
 
         CN.Open()
@@ -124,7 +119,6 @@ Public Class frmAddFeeds
         Dim DT As DataTable = DS.Tables("FeedLibrary")
 
         For RowCtr As Integer = 0 To DT.Rows.Count - 1
-            Feed = Nothing
             Feed = New clsFeed
             With Feed
 
@@ -228,8 +222,7 @@ Public Class frmAddFeeds
         'Clear the feed lists
         For Ctr As Integer = 0 To Me.Controls.Count - 1
             If Me.Controls(Ctr).GetType Is GetType(ListBox) Then
-                Dim FeedList As ListBox = Nothing
-                FeedList = CType(Controls.Item(Ctr), ListBox)
+                Dim FeedList As ListBox = CType(Controls.Item(Ctr), ListBox)
                 FeedList.Items.Clear()
             End If
         Next
@@ -276,7 +269,7 @@ Public Class frmAddFeeds
     Private Sub ShowFeeds(ByVal Feeds As ArrayList)
         'Setup variables
         Dim Feed As clsFeed
-        Dim ctr As Integer = 0
+        Dim Ctr As Integer = 0
         Dim Col As Integer = 0
 
         'Quit if no feeds are selected
@@ -301,76 +294,76 @@ Public Class frmAddFeeds
 
         'Set up headers
         Col = 0
-        grdFeedData(0, col) = RM.GetString("fdFeedName")
-        col += 1
-        grdFeedData(0, col) = RM.GetString("fdCategory")
-        col += 1
-        grdFeedData(0, col) = RM.GetString("fdIFN")
-        col += 1
-        grdFeedData(0, col) = RM.GetString("fdCost")
-        col += 1
-        grdFeedData(0, col) = RM.GetString("fdForage")
-        col += 1
-        grdFeedData(0, col) = RM.GetString("fdDM")
-        col += 1
-        grdFeedData(0, col) = RM.GetString("fdNDF")
-        col += 1
-        grdFeedData(0, col) = RM.GetString("fdLignin")
-        col += 1
-        grdFeedData(0, col) = RM.GetString("fdCP")
-        col += 1
-        grdFeedData(0, col) = RM.GetString("fdStarch")
-        col += 1
-        grdFeedData(0, col) = RM.GetString("fdFat")
-        col += 1
-        grdFeedData(0, col) = RM.GetString("fdAsh")
-        col += 1
-        grdFeedData(0, col) = RM.GetString("fdeNDF")
-        col += 1
-        grdFeedData(0, col) = RM.GetString("fdSolP")
-        col += 1
-        grdFeedData(0, col) = RM.GetString("fdNPN")
-        col += 1
-        grdFeedData(0, col) = RM.GetString("fdNDFIP")
-        col += 1
-        grdFeedData(0, col) = RM.GetString("fdADFIP")
-        col += 1
-        grdFeedData(0, col) = RM.GetString("fdCA")
-        col += 1
-        grdFeedData(0, col) = RM.GetString("fdCB1")
-        col += 1
-        grdFeedData(0, col) = RM.GetString("fdCB2")
-        col += 1
-        grdFeedData(0, col) = RM.GetString("fdPA")
-        col += 1
-        grdFeedData(0, col) = RM.GetString("fdPB1")
-        col += 1
-        grdFeedData(0, col) = RM.GetString("fdPB2")
-        col += 1
-        grdFeedData(0, col) = RM.GetString("fdPB3")
-        col += 1
-        grdFeedData(0, col) = RM.GetString("fdCA_ID")
-        col += 1
-        grdFeedData(0, col) = RM.GetString("fdCB1_ID")
-        col += 1
-        grdFeedData(0, col) = RM.GetString("fdCB2_ID")
-        col += 1
-        grdFeedData(0, col) = RM.GetString("fdPA_ID")
-        col += 1
-        grdFeedData(0, col) = RM.GetString("fdPB1_ID")
-        col += 1
-        grdFeedData(0, col) = RM.GetString("fdPB2_ID")
-        col += 1
-        grdFeedData(0, col) = RM.GetString("fdPB3_ID")
-        col += 1
-        grdFeedData(0, col) = RM.GetString("fdFat_ID")
-        col += 1
-        grdFeedData(0, col) = RM.GetString("fdAsh_ID")
-        col += 1
-        grdFeedData(0, col) = RM.GetString("fdCalcium")
-        col += 1
-        grdFeedData(0, col) = RM.GetString("fdPhosphorus")
-        col += 1
+        grdFeedData(0, Col) = RM.GetString("fdFeedName")
+        Col += 1
+        grdFeedData(0, Col) = RM.GetString("fdCategory")
+        Col += 1
+        grdFeedData(0, Col) = RM.GetString("fdIFN")
+        Col += 1
+        grdFeedData(0, Col) = RM.GetString("fdCost")
+        Col += 1
+        grdFeedData(0, Col) = RM.GetString("fdForage")
+        Col += 1
+        grdFeedData(0, Col) = RM.GetString("fdDM")
+        Col += 1
+        grdFeedData(0, Col) = RM.GetString("fdNDF")
+        Col += 1
+        grdFeedData(0, Col) = RM.GetString("fdLignin")
+        Col += 1
+        grdFeedData(0, Col) = RM.GetString("fdCP")
+        Col += 1
+        grdFeedData(0, Col) = RM.GetString("fdStarch")
+        Col += 1
+        grdFeedData(0, Col) = RM.GetString("fdFat")
+        Col += 1
+        grdFeedData(0, Col) = RM.GetString("fdAsh")
+        Col += 1
+        grdFeedData(0, Col) = RM.GetString("fdeNDF")
+        Col += 1
+        grdFeedData(0, Col) = RM.GetString("fdSolP")
+        Col += 1
+        grdFeedData(0, Col) = RM.GetString("fdNPN")
+        Col += 1
+        grdFeedData(0, Col) = RM.GetString("fdNDFIP")
+        Col += 1
+        grdFeedData(0, Col) = RM.GetString("fdADFIP")
+        Col += 1
+        grdFeedData(0, Col) = RM.GetString("fdCA")
+        Col += 1
+        grdFeedData(0, Col) = RM.GetString("fdCB1")
+        Col += 1
+        grdFeedData(0, Col) = RM.GetString("fdCB2")
+        Col += 1
+        grdFeedData(0, Col) = RM.GetString("fdPA")
+        Col += 1
+        grdFeedData(0, Col) = RM.GetString("fdPB1")
+        Col += 1
+        grdFeedData(0, Col) = RM.GetString("fdPB2")
+        Col += 1
+        grdFeedData(0, Col) = RM.GetString("fdPB3")
+        Col += 1
+        grdFeedData(0, Col) = RM.GetString("fdCA_ID")
+        Col += 1
+        grdFeedData(0, Col) = RM.GetString("fdCB1_ID")
+        Col += 1
+        grdFeedData(0, Col) = RM.GetString("fdCB2_ID")
+        Col += 1
+        grdFeedData(0, Col) = RM.GetString("fdPA_ID")
+        Col += 1
+        grdFeedData(0, Col) = RM.GetString("fdPB1_ID")
+        Col += 1
+        grdFeedData(0, Col) = RM.GetString("fdPB2_ID")
+        Col += 1
+        grdFeedData(0, Col) = RM.GetString("fdPB3_ID")
+        Col += 1
+        grdFeedData(0, Col) = RM.GetString("fdFat_ID")
+        Col += 1
+        grdFeedData(0, Col) = RM.GetString("fdAsh_ID")
+        Col += 1
+        grdFeedData(0, Col) = RM.GetString("fdCalcium")
+        Col += 1
+        grdFeedData(0, Col) = RM.GetString("fdPhosphorus")
+        Col += 1
 
         'Move through the selected feeds and add the data to the grid
         Ctr = 1
@@ -523,15 +516,11 @@ Public Class frmAddFeeds
         Dim Feeds As ArrayList = New ArrayList
         Dim TempFeed As ArrayList = New ArrayList
 
-        Feeds.Clear()
-        TempFeed.Clear()
-
         'Find which feeds are selected
         For Ctr As Integer = 0 To Me.Controls.Count - 1
             ' Every control of exactly type ListBox is treated as a feed category list.
             If Me.Controls(Ctr).GetType Is GetType(ListBox) Then
-                Dim ListSelected As ListBox = Nothing
-                ListSelected = CType(Controls.Item(Ctr), ListBox)
+                Dim ListSelected As ListBox = CType(Controls.Item(Ctr), ListBox)
                 For Each SelectedFeed In ListSelected.SelectedItems       'Recursively move through selecetd items
                     Feeds.Add(SelectedFeed)                               'and add them to the selected feeds array
                 Next
@@ -577,8 +566,6 @@ Public Class frmAddFeeds
         Next
         CB = New OleDbCommandBuilder(DA)
         DS = New DataSet
-
-        DS.Clear()
         DA.FillSchema(DS, SchemaType.Source, "FeedLibrary")
 
         CN.Open()
@@ -590,7 +577,6 @@ Public Class frmAddFeeds
 
 
         For RowCtr As Integer = 0 To DT.Rows.Count - 1
-            Feed = Nothing
             Feed = New clsFeed
             With Feed
 
