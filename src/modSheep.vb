@@ -347,7 +347,6 @@ Module modSheep
             FS = New IO.FileStream(PathAndName, IO.FileMode.Open)
             SR = New IO.StreamReader(FS)
 
-            Sheep = Nothing
             Sheep = New clsSheep
             With Sheep
                 .AnimalType = SR.ReadLine 'Animal Type
@@ -375,7 +374,6 @@ Module modSheep
                 If NumFeeds > 0 Then
                     ' Each feed takes 35 lines, in the order SaveFeed writes them.
                     For i = 0 To NumFeeds - 1
-                        FD = Nothing
                         FD = LoadFeed(SR)
                         .AddFeedToRation(FD, 0, -1)
                     Next i
@@ -443,7 +441,7 @@ Module modSheep
             .Ca = CSng(SR.ReadLine)
             .P = CSng(SR.ReadLine)
         End With
-        Return (Fd)
+        Return Fd
     End Function
 
     ''' <summary>
@@ -540,7 +538,6 @@ Module modSheep
     ''' Ewe".
     ''' </summary>
     Public Sub CreateDefaultSimulation()
-        Sheep = Nothing
         Sheep = New clsSheep("Lactating Ewe")
     End Sub
 
